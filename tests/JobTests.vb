@@ -7,6 +7,7 @@ Public Class JobTests
     Private ReadOnly scratch As String = Path.Combine(Path.GetTempPath(), Path.GetRandomFileName())
     Private ReadOnly home As String = Environment.CurrentDirectory
     Private ReadOnly form As New Main
+    Private shellIds As Integer() = {}
 
     Public Sub New()
         If Not Environment.GetEnvironmentVariable("PATH").StartsWith(Stubs) Then
@@ -61,11 +62,12 @@ Public Class JobTests
         form.cmdStartExplorer.Enabled = True
         form.cmdStartExplorer.PerformClick()
 
-        Assert.True(WaitFor(AddressOf ShellRunning))
+        Assert.True(WaitFor(AddressOf ShellStarted))
         AssertEnabled(startExplorer:=False, closeExplorer:=False, changeOrb:=True)
     End Sub
 
-    ' Clicks Change Orb and, once its dialog is up, picks a new bitmap in it as a user would.
+    ' Clicks Change Orb and, once its dialog is up, picks a new bitmap: FileOk is raised on obd as
+    ' the dialog raises it, and the dialog closes.
     Private Function ChangeOrb() As String
         Dim picture = Path.Combine(scratch, "picked.bmp")
         Using bitmap As New Bitmap(54, 162, Imaging.PixelFormat.Format24bppRgb), canvas = Graphics.FromImage(bitmap)
@@ -89,16 +91,20 @@ Public Class JobTests
 
     Private Sub StartShell()
         Shell("explorer.exe", AppWinStyle.Hide)
-        Assert.True(WaitFor(AddressOf ShellRunning))
+        Assert.True(WaitFor(AddressOf ShellStarted))
     End Sub
 
-    Private Function ShellIds() As Integer()
-        If Not File.Exists("explorer.exe.pids") Then Return {}
-        Return File.ReadAllLines("explorer.exe.pids").Select(AddressOf Integer.Parse).ToArray()
+    ' Reads the ids that the stand-in shell recorded and tells whether it runs.
+    Private Function ShellStarted() As Boolean
+        If File.Exists("explorer.exe.pids") Then
+            shellIds = File.ReadAllLines("explorer.exe.pids").Select(AddressOf Integer.Parse).ToArray()
+        End If
+        Return ShellRunning()
     End Function
 
     Private Function ShellRunning() As Boolean
-        Return ShellIds().Any(Function(id) Process.GetProcesses().Any(Function(p) p.Id = id))
+        Dim running = Process.GetProcesses().Select(Function(p) p.Id).ToList()
+        Return shellIds.Any(AddressOf running.Contains)
     End Function
 
     Private Shared Function WaitFor(condition As Func(Of Boolean)) As Boolean
@@ -120,7 +126,8 @@ Public Class JobTests
     End Sub
 
     Public Sub Dispose() Implements IDisposable.Dispose
-        For Each id In ShellIds()
+        ShellStarted()
+        For Each id In shellIds
             Try
                 Process.GetProcessById(id).Kill()
             Catch ex As Exception When TypeOf ex Is ArgumentException OrElse TypeOf ex Is InvalidOperationException
