@@ -44,6 +44,7 @@ Namespace My
             End Get
         End Property
     End Class
+
     <Global.Microsoft.VisualBasic.HideModuleNameAttribute(), _
      Global.System.Diagnostics.DebuggerNonUserCodeAttribute(), _
      Global.System.Runtime.CompilerServices.CompilerGeneratedAttribute()> _
