@@ -48,6 +48,36 @@ Public Class JobTests
     End Sub
 
     <Fact>
+    Public Sub ChangeOrbKeepsTheOriginalBackupWhenCancelledOrRunAgain()
+        Dim original = File.ReadAllBytes("C:\Windows\explorer.exe")
+        form.chbAutoClose.Checked = False
+        ChangeOrb()
+        Assert.True(WaitFor(Function() Not File.Exists("orb.bmp")))
+        form.cmdChangeOrb.Enabled = True
+        ChangeOrb(cancel:=True)
+        Dim picture = ChangeOrb(KnownColor.Teal)
+
+        Assert.Equal(original, File.ReadAllBytes("C:\Windows\explorer.old"))
+        Assert.Contains(Latin1(File.ReadAllBytes(picture)).Substring(14), Latin1(File.ReadAllBytes("C:\Windows\explorer.exe")))
+    End Sub
+
+    <Fact>
+    Public Sub ChangeOrbWithoutTheEditorPutsTheOriginalBack()
+        Dim original = File.ReadAllBytes("C:\Windows\explorer.exe")
+        StartShell()
+        Dim bin = Directory.CreateDirectory(Path.Combine(scratch, "bin")).FullName
+        For Each stub In Directory.GetFiles(Stubs).Where(Function(f) Path.GetFileName(f) <> "r.exe")
+            File.Copy(stub, Path.Combine(bin, Path.GetFileName(stub)))
+        Next
+        Environment.SetEnvironmentVariable("PATH", Environment.GetEnvironmentVariable("PATH").Replace(Stubs, bin))
+        ChangeOrb()
+
+        Assert.Equal(original, File.ReadAllBytes("C:\Windows\explorer.exe"))
+        Assert.True(ShellRunning())
+        AssertEnabled(startExplorer:=False, closeExplorer:=False, changeOrb:=True)
+    End Sub
+
+    <Fact>
     Public Sub CloseExplorerEndsTheShell()
         StartShell()
         form.cmdCloseExplorer.Enabled = True
@@ -67,11 +97,11 @@ Public Class JobTests
     End Sub
 
     ' Clicks Change Orb and, once its dialog is up, picks a new bitmap: FileOk is raised on obd as
-    ' the dialog raises it, and the dialog closes.
-    Private Function ChangeOrb() As String
+    ' the dialog raises it, unless the pick is cancelled, and the dialog closes.
+    Private Function ChangeOrb(Optional background As KnownColor = KnownColor.Orange, Optional cancel As Boolean = False) As String
         Dim picture = Path.Combine(scratch, "picked.bmp")
         Using bitmap As New Bitmap(54, 162, Imaging.PixelFormat.Format24bppRgb), canvas = Graphics.FromImage(bitmap)
-            canvas.Clear(Color.Orange)
+            canvas.Clear(Color.FromKnownColor(background))
             canvas.FillEllipse(Brushes.Navy, 5, 60, 44, 44)
             bitmap.Save(picture, Imaging.ImageFormat.Bmp)
         End Using
@@ -79,7 +109,7 @@ Public Class JobTests
             Sub()
                 RemoveHandler Application.Idle, pick
                 form.obd.FileName = picture
-                GetType(FileDialog).GetMethod("OnFileOk", Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Instance).Invoke(form.obd, {New CancelEventArgs})
+                If Not cancel Then GetType(FileDialog).GetMethod("OnFileOk", Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Instance).Invoke(form.obd, {New CancelEventArgs})
                 For Each dialog In Application.OpenForms.Cast(Of Form)().Where(Function(f) f IsNot form).ToList()
                     dialog.Close()
                 Next
