@@ -1,7 +1,7 @@
 Imports System
 Public Class Main
 
-    Private Sub ood_FileOk(ByVal sender As System.Object, ByVal e As System.ComponentModel.CancelEventArgs) Handles obd.FileOk
+    Private Sub obd_FileOk(ByVal sender As System.Object, ByVal e As System.ComponentModel.CancelEventArgs) Handles obd.FileOk
         If imgOrbPreview.Image IsNot Nothing Then imgOrbPreview.Image.Dispose()
         imgOrbPreview.Image = System.Drawing.Image.FromStream(New IO.MemoryStream(IO.File.ReadAllBytes(obd.FileName)))
         imgOrbPreview.Image.Save("orb.bmp", System.Drawing.Imaging.ImageFormat.Bmp)
